@@ -26,7 +26,7 @@ Public Partial Class _Default
         If Not Page.IsPostBack Then
             sScriptBlock += " <script type='text/javascript'>"
             sScriptBlock += "         $(document).ready(function() {"
-            sScriptBlock += "         $.fn.colorbox({href:'http://www.popup-demo.example',open:true,iframe:true,width:800,height:800,overlayClose:false,opacity:.4,speed:500});"
+            sScriptBlock += "         $.colorbox({href:'http://www.popup-demo.example',open:true,iframe:true,width:800,height:800,overlayClose:false,opacity:.4,speed:500});"
             sScriptBlock += "         });"
             sScriptBlock += " </script>"
 
@@ -88,9 +88,9 @@ Public Partial Class _Default
         sScriptBlock += "<script type='text/javascript'>"
         sScriptBlock += "$(document).ready(function(){"
         ' Only width, height and transition are quoted, so an iWidth of 80 gives width:'80%'.
-        ' dOpacity is written with the current culture, so the script stays valid JavaScript only
-        ' where the decimal separator is a period.
-        sScriptBlock += "  $('." & sUniqueClassName & "').colorbox({escKey:" & sBooleanAsString2 & ",overlayClose:" & bOverlayClose.ToString.ToLower & ", width:'" & iWidth & "%', height:'" & iHeight & "%',opacity:" & dOpacity & ",transition:'" & sTransition & "',speed:" & iSpeed & ", iframe:" & sBooleanAsString & sOnClosedFunctionAppend & sOnClosedFunctionAppend & sHideCloseXFunctionAppend & "});"
+        ' dOpacity is written culture-invariantly, so the script stays valid JavaScript where the
+        ' decimal separator is a comma.
+        sScriptBlock += "  $('." & sUniqueClassName & "').colorbox({escKey:" & sBooleanAsString2 & ",overlayClose:" & bOverlayClose.ToString.ToLower & ", width:'" & iWidth & "%', height:'" & iHeight & "%',opacity:" & dOpacity.ToString(Globalization.CultureInfo.InvariantCulture) & ",transition:'" & sTransition & "',speed:" & iSpeed & ", iframe:" & sBooleanAsString & sOnClosedFunctionAppend & sOnClosedFunctionAppend & sHideCloseXFunctionAppend & "});"
         sScriptBlock += "         });"
         sScriptBlock += "</script>"
         ' The class name doubles as the script key, and a repeated key is ignored, so two links
@@ -118,7 +118,7 @@ Public Partial Class _Default
         sScriptBlock += "         $(document).ready(function() {"
         ' Same popup as the first-load script, which Page_Load skips on postbacks, so this is the
         ' only popup opened here.
-        sScriptBlock += "         $.fn.colorbox({href:'http://www.popup-demo.example',open:true,iframe:true,width:800,height:800,overlayClose:false,opacity:.4,speed:500});"
+        sScriptBlock += "         $.colorbox({href:'http://www.popup-demo.example',open:true,iframe:true,width:800,height:800,overlayClose:false,opacity:.4,speed:500});"
         sScriptBlock += "         });"
         sScriptBlock += " </script>"
 
