@@ -39,12 +39,12 @@ Public Partial Class _Default
         'function optimizedly generates scripts and links...for an unlimited amount of links...
         Dim sScriptBlock As String
         Dim sLinkBlock As String
-        Dim sBooleanAsString As String
+        Dim sIFrameAsString As String
 
         ' Boolean.ToString gives True or False, but JavaScript needs the lowercase literals.
-        sBooleanAsString = biFrame.ToString.ToLower
-        Dim sBooleanAsString2 As String
-        sBooleanAsString2 = bEscKey.ToString.ToLower
+        sIFrameAsString = biFrame.ToString.ToLower
+        Dim sEscKeyAsString As String
+        sEscKeyAsString = bEscKey.ToString.ToLower
 
         Dim sOnClosedFunctionAppend As String
         Dim sHTMLBrowserFunction As String
@@ -90,7 +90,7 @@ Public Partial Class _Default
         ' Only width, height and transition are quoted, so an iWidth of 80 gives width:'80%'.
         ' dOpacity is written culture-invariantly, so the script stays valid JavaScript where the
         ' decimal separator is a comma.
-        sScriptBlock += "  $('." & sUniqueClassName & "').colorbox({escKey:" & sBooleanAsString2 & ",overlayClose:" & bOverlayClose.ToString.ToLower & ", width:'" & iWidth & "%', height:'" & iHeight & "%',opacity:" & dOpacity.ToString(Globalization.CultureInfo.InvariantCulture) & ",transition:'" & sTransition & "',speed:" & iSpeed & ", iframe:" & sBooleanAsString & sOnClosedFunctionAppend & sOnClosedFunctionAppend & sHideCloseXFunctionAppend & "});"
+        sScriptBlock += "  $('." & sUniqueClassName & "').colorbox({escKey:" & sEscKeyAsString & ",overlayClose:" & bOverlayClose.ToString.ToLower & ", width:'" & iWidth & "%', height:'" & iHeight & "%',opacity:" & dOpacity.ToString(Globalization.CultureInfo.InvariantCulture) & ",transition:'" & sTransition & "',speed:" & iSpeed & ", iframe:" & sIFrameAsString & sOnClosedFunctionAppend & sOnClosedFunctionAppend & sHideCloseXFunctionAppend & "});"
         sScriptBlock += "         });"
         sScriptBlock += "</script>"
         ' The class name doubles as the script key, and a repeated key is ignored, so two links
