@@ -90,7 +90,7 @@ Public Partial Class _Default
         ' Only width, height and transition are quoted, so an iWidth of 80 gives width:'80%'.
         ' dOpacity is written culture-invariantly, so the script stays valid JavaScript where the
         ' decimal separator is a comma.
-        sScriptBlock += "  $('." & sUniqueClassName & "').colorbox({escKey:" & sEscKeyAsString & ",overlayClose:" & bOverlayClose.ToString.ToLower & ", width:'" & iWidth & "%', height:'" & iHeight & "%',opacity:" & dOpacity.ToString(Globalization.CultureInfo.InvariantCulture) & ",transition:'" & sTransition & "',speed:" & iSpeed & ", iframe:" & sIFrameAsString & sOnClosedFunctionAppend & sOnClosedFunctionAppend & sHideCloseXFunctionAppend & "});"
+        sScriptBlock += "  $('." & sUniqueClassName & "').colorbox({escKey:" & sEscKeyAsString & ",overlayClose:" & bOverlayClose.ToString.ToLower & ", width:'" & iWidth & "%', height:'" & iHeight & "%',opacity:" & dOpacity.ToString(Globalization.CultureInfo.InvariantCulture) & ",transition:'" & sTransition & "',speed:" & iSpeed & ", iframe:" & sIFrameAsString & sOnClosedFunctionAppend & sHideCloseXFunctionAppend & "});"
         sScriptBlock += "         });"
         sScriptBlock += "</script>"
         ' The class name doubles as the script key, and a repeated key is ignored, so two links
