@@ -9,7 +9,7 @@ Public Partial Class _Default
 
     'ultra generating functions like it's perl or the 90's or whatever
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        'id(s) need to be unique, but CLASSES are not, and since JQuery selects classes in car & friends examples, make a generator that uses classes instead of ids...so that the ids dont have to be unique, just the class name 
+        'id(s) need to be unique, but CLASSES are not, and since JQuery selects classes in colorbox & friends examples, make a generator that uses classes instead of ids...so that the ids dont have to be unique, just the class name 
         ltlEdit.Text = GenerateColorBoxLink("id1", "http://www.popup-demo.example", "wow!", "SomethingUnique", False, 80, 80, 0.4, "elastic", 500, True, True)
         ' Links are rebuilt on every request, postbacks included, because startup scripts must be
         ' registered again each time.
@@ -17,7 +17,7 @@ Public Partial Class _Default
         ' The close X is hidden and Esc stays on, so this popup closes by Esc or by the AutoClose
         ' page's button.
         ltlAutoClose.Text = GenerateColorBoxLink("id3", "AutoClose.aspx", "Programmatically Close", "SomethingElseUniquePC", False, 80, 80, 0.4, "elastic", 500, True, True, "DoIt()", True)
-        'if we wanted175% autoopen on load however..
+        'if we wanted to autoopen on load however..
 
         Dim sScriptBlock As String = "" 'itty bitty empty placeholder, but dont put nothing in onstartup script
 
